@@ -112,6 +112,13 @@ Public Class CalibrationForm
 
     End Sub
 
+    Private Sub PreviewPic_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        If e.Button = System.Windows.Forms.MouseButtons.Left Then
+            moveactive = True
+            m_PanStartPoint = e.Location
+        End If
+    End Sub
+
     Private Sub PreviewPic_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PreviewPic.MouseMove
 
 
@@ -195,7 +202,9 @@ Public Class CalibrationForm
             Dim srcimg As Bitmap = New Bitmap(Video.GetClipboardImage(Video.GethHwnd))
             ' The centre is read back from the text boxes that drawretangle fills, so each frame
             ' uses the centre from the previous redraw. Val gives 0 for empty or non-numeric text.
+            greyScale.Gray = CheckBox1.Checked
             imgc = greyScale.Process(srcimg, Val(widthText.Text), Val(hightText.Text), threaddoor, 640)
+            threshold = greyScale.GrayValue
             PreviewPic.Image = imgc
 
             drawretangle()
