@@ -15,10 +15,11 @@ Public Class greyScale
         Dim y As Integer = Math.Min(Int(centerY * scale), frame.Height - 1)
         Dim data As BitmapData = frame.LockBits(New Rectangle(0, 0, frame.Width, frame.Height), ImageLockMode.ReadWrite, PixelFormat.Format32bppArgb)
         Dim px(data.Stride * frame.Height - 1) As Byte
+        Dim centre As Integer = y * data.Stride + x * 4
         Marshal.Copy(data.Scan0, px, 0, px.Length)
         For i As Integer = 0 To px.Length - 4 Step 4
             Dim v As Integer = (px(i + 2) * 299 + px(i + 1) * 587 + px(i) * 114) \ 1000
-            If i = y * data.Stride + x * 4 Then GrayValue = v
+            If i = centre Then GrayValue = v
             If Not Gray Then v = If(v > level, 255, 0)
             px(i) = v : px(i + 1) = v : px(i + 2) = v
         Next
