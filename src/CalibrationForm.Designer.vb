@@ -8,6 +8,8 @@ Partial Class CalibrationForm
         If disposing AndAlso components IsNot Nothing Then
             components.Dispose()
         End If
+        'Mono's NotifyIcon does not join components; left to its finalizer, it fails at exit.
+        If disposing Then NotifyIcon1.Dispose()
         MyBase.Dispose(disposing)
     End Sub
 

@@ -7,10 +7,7 @@ Public Class CalibrationFormTests
 
     Private ReadOnly form As CalibrationForm = Program.Start()
 
-    ' Mono's NotifyIcon does not join the form's components, and its finalizer fails once the
-    ' display is closed at the runner's exit: it is disposed here, before the form.
     Public Sub Dispose() Implements IDisposable.Dispose
-        form.NotifyIcon1.Dispose()
         form.Dispose()
     End Sub
 
