@@ -98,6 +98,7 @@ Public Class CalibrationForm
 
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message, "error message", MessageBoxButtons.OK, MessageBoxIcon.Hand, MessageBoxDefaultButton.Button1)
         End Try
 
     End Sub
@@ -175,8 +176,8 @@ Public Class CalibrationForm
         ' Lines drawn through g are not kept by the control. Refresh wipes the last crosshair and
         ' any later repaint wipes the new one, so this must run before the DrawLine calls.
         PreviewPic.Refresh()
-        g.DrawLine(p, lefttopx, lefttopy + 10, lefttopx + 20, lefttopy + 10)
-        g.DrawLine(p, lefttopx + 10, lefttopy, lefttopx + 10, lefttopy + 20)
+        g.DrawLine(p, lefttopx, lefttopy + h / 2.0F, lefttopx + w, lefttopy + h / 2.0F)
+        g.DrawLine(p, lefttopx + w / 2.0F, lefttopy, lefttopx + w / 2.0F, lefttopy + h)
         door.Text = threshold
         ' Centre = top-left + half the side. With the default 20 px box at 310,230 this shows
         ' 320,240, the middle of the 640x480 preview.
@@ -199,13 +200,17 @@ Public Class CalibrationForm
         Try
 
             Dim imgc As Bitmap
-            Dim srcimg As Bitmap = New Bitmap(Video.GetClipboardImage(Video.GethHwnd))
+            Dim clip As Image = Video.GetClipboardImage(Video.GethHwnd)
+            Dim srcimg As Bitmap = New Bitmap(clip)
+            clip.Dispose()
             ' The centre is read back from the text boxes that drawretangle fills, so each frame
             ' uses the centre from the previous redraw. Val gives 0 for empty or non-numeric text.
             greyScale.Gray = CheckBox1.Checked
             imgc = greyScale.Process(srcimg, Val(widthText.Text), Val(hightText.Text), threaddoor, 640)
             threshold = greyScale.GrayValue
+            Dim previous As Image = PreviewPic.Image
             PreviewPic.Image = imgc
+            If previous IsNot Nothing Then previous.Dispose()
 
             drawretangle()
 
@@ -241,8 +246,8 @@ Public Class CalibrationForm
         w = w - 2 : h = w
 
         ' Shrinking never goes below the size in SizeText, which defaults to 20.
-        If w < Int(SizeText.Text) Then
-            w = Int(SizeText.Text)
+        If w < Int(Val(SizeText.Text)) Then
+            w = Int(Val(SizeText.Text))
             h = w
         End If
 
@@ -255,6 +260,8 @@ Public Class CalibrationForm
         Dim pichandle As IntPtr = GUI.GetDC(PreviewPic.Handle)
         Dim picg As Graphics = Graphics.FromHdc(pichandle)
         picg.FillRectangle(br, New Rectangle(0, 0, 320, 240))
+        br.Dispose()
+        picg.Dispose()
         GUI.ReleaseDC(PreviewPic.Handle, pichandle)
 
     End Sub
@@ -289,8 +296,11 @@ Public Class CalibrationForm
 
         ' Text drawn straight to the device context is erased by the next Refresh. It therefore
         ' has to come after drawretangle, and it lasts only until the next redraw.
-        picg.DrawString("前一次畫面：" + n.ToString + ",X=" + widthText.Text + " , Y=" + hightText.Text, New Font("細明體", 10), Brushes.Yellow, 10.0F, 10.0F)
+        Using textFont As New Font("細明體", 10)
+            picg.DrawString("前一次畫面：" + n.ToString + ",X=" + widthText.Text + " , Y=" + hightText.Text, textFont, Brushes.Yellow, 10.0F, 10.0F)
+        End Using
 
+        picg.Dispose()
         GUI.ReleaseDC(PreviewPic.Handle, pichandle)
 
 
@@ -347,7 +357,9 @@ Public Class CalibrationForm
 
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
 
-        mythreshold = Registry.CurrentUser.OpenSubKey("Software\LightPen", True).GetValue("CheckEnv Threshold")
+        Using key As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\LightPen", True)
+            mythreshold = key.GetValue("CheckEnv Threshold")
+        End Using
         ThresholdText.Text = mythreshold
 
     End Sub
@@ -358,12 +370,13 @@ Public Class CalibrationForm
         Try
             ' Val gives 0 for non-numeric text, so such text passes this check and writes 0.
             If Val(ThresholdText.Text) >= 0 And Val(ThresholdText.Text) <= 255 Then
-                Registry.CurrentUser.OpenSubKey("Software\LightPen", True).SetValue("CheckEnv Threshold", Val(ThresholdText.Text), RegistryValueKind.DWord)
+                Using key As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\LightPen", True)
+                    key.SetValue("CheckEnv Threshold", Val(ThresholdText.Text), RegistryValueKind.DWord)
+                End Using
 
             Else
-                ' mythreshold stays Nothing until Get has been pressed. In that case this line
-                ' raises, and the Catch reports it.
-                ThresholdText.Text = mythreshold.ToString
+                ' mythreshold stays Nothing until Get has been pressed. In that case the box is cleared.
+                ThresholdText.Text = mythreshold
                 MessageBox.Show("Threshold value must be between 0 to 255 ", "error", MessageBoxButtons.OK, MessageBoxIcon.Hand, MessageBoxDefaultButton.Button1)
 
             End If

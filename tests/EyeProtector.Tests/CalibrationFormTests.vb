@@ -39,9 +39,12 @@ Public Class CalibrationFormTests
     Public Sub PreviewShowsTheFrameOfTheFileGiven()
         Preview(Color.White, Color.White)
         Assert.Equal(Color.White.ToArgb(), Shown())
+        Dim first As Image = form.PreviewPic.Image
         Program.Camera(Color.Black, Color.Black)
         Program.Pump(300)
         Assert.Equal(Color.Black.ToArgb(), Shown())
+        ' The frame shown before is let go: a disposed image has no width.
+        Assert.Throws(Of ArgumentException)(Function() first.Width)
     End Sub
 
     <Fact>
@@ -101,9 +104,19 @@ Public Class CalibrationFormTests
         form.Button1.PerformClick()
         Assert.Equal(22, form.Getwidth())
         Assert.Equal("321", form.widthText.Text)
-        form.Button2.PerformClick()
-        form.Button2.PerformClick()
+        For grow As Integer = 1 To 4
+            form.Button1.PerformClick()
+        Next
+        ' The cross spans the 30 px box at 310,230: its upright runs down x = 325 to y = 260.
+        Program.Pump(100)
+        Assert.Equal(Color.Red.ToArgb(), Program.OnScreen(form.PreviewPic).GetPixel(325, 257).ToArgb())
+        For shrink As Integer = 1 To 6
+            form.Button2.PerformClick()
+        Next
         Assert.Equal(20, form.Getwidth())
+        form.SizeText.Text = ""
+        form.Button2.PerformClick()
+        Assert.Equal(18, form.Getwidth())
     End Sub
 
     <Fact>
