@@ -131,8 +131,8 @@ Public Class CalibrationForm
             If moveactive Then
 
 
-                ' The movement is relative to the last mouse point, which is reset at 570. A move
-                ' from 100 to 105 shifts the box 5 px.
+                ' The movement is relative to the last mouse point, which is reset after each move.
+                ' A move from 100 to 105 shifts the box 5 px.
                 deltaX = e.X - m_PanStartPoint.X
                 deltaY = e.Y - m_PanStartPoint.Y
                 lefttopx = lefttopx + deltaX
