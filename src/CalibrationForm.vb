@@ -206,7 +206,7 @@ Public Class CalibrationForm
             ' The centre is read back from the text boxes that drawretangle fills, so each frame
             ' uses the centre from the previous redraw. Val gives 0 for empty or non-numeric text.
             greyScale.Gray = CheckBox1.Checked
-            imgc = greyScale.Process(srcimg, Val(widthText.Text), Val(hightText.Text), threaddoor, 640)
+            imgc = greyScale.Process(srcimg, Val(widthText.Text), Val(hightText.Text), threaddoor, PreviewPic.Width)
             threshold = greyScale.GrayValue
             Dim previous As Image = PreviewPic.Image
             PreviewPic.Image = imgc
