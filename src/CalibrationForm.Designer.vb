@@ -28,8 +28,8 @@ Partial Class CalibrationForm
         Me.defaultButton = New System.Windows.Forms.Button
         Me.Label1 = New System.Windows.Forms.Label
         Me.Label2 = New System.Windows.Forms.Label
-        Me.widthText = New System.Windows.Forms.TextBox
-        Me.hightText = New System.Windows.Forms.TextBox
+        Me.centerXText = New System.Windows.Forms.TextBox
+        Me.centerYText = New System.Windows.Forms.TextBox
         Me.GroupBox2 = New System.Windows.Forms.GroupBox
         Me.Button4 = New System.Windows.Forms.Button
         Me.Button3 = New System.Windows.Forms.Button
@@ -120,19 +120,19 @@ Partial Class CalibrationForm
         Me.Label2.TabIndex = 4
         Me.Label2.Text = "Center Y:"
         '
-        'widthText
+        'centerXText
         '
-        Me.widthText.Location = New System.Drawing.Point(62, 15)
-        Me.widthText.Name = "widthText"
-        Me.widthText.Size = New System.Drawing.Size(39, 22)
-        Me.widthText.TabIndex = 5
+        Me.centerXText.Location = New System.Drawing.Point(62, 15)
+        Me.centerXText.Name = "centerXText"
+        Me.centerXText.Size = New System.Drawing.Size(39, 22)
+        Me.centerXText.TabIndex = 5
         '
-        'hightText
+        'centerYText
         '
-        Me.hightText.Location = New System.Drawing.Point(62, 48)
-        Me.hightText.Name = "hightText"
-        Me.hightText.Size = New System.Drawing.Size(39, 22)
-        Me.hightText.TabIndex = 6
+        Me.centerYText.Location = New System.Drawing.Point(62, 48)
+        Me.centerYText.Name = "centerYText"
+        Me.centerYText.Size = New System.Drawing.Size(39, 22)
+        Me.centerYText.TabIndex = 6
         '
         'GroupBox2
         '
@@ -141,9 +141,9 @@ Partial Class CalibrationForm
         Me.GroupBox2.Controls.Add(Me.viewButton)
         Me.GroupBox2.Controls.Add(Me.Label1)
         Me.GroupBox2.Controls.Add(Me.okButton)
-        Me.GroupBox2.Controls.Add(Me.hightText)
+        Me.GroupBox2.Controls.Add(Me.centerYText)
         Me.GroupBox2.Controls.Add(Me.Label2)
-        Me.GroupBox2.Controls.Add(Me.widthText)
+        Me.GroupBox2.Controls.Add(Me.centerXText)
         Me.GroupBox2.Location = New System.Drawing.Point(736, 12)
         Me.GroupBox2.Name = "GroupBox2"
         Me.GroupBox2.Size = New System.Drawing.Size(118, 212)
@@ -383,8 +383,8 @@ Partial Class CalibrationForm
     Friend WithEvents defaultButton As System.Windows.Forms.Button
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents Label2 As System.Windows.Forms.Label
-    Friend WithEvents widthText As System.Windows.Forms.TextBox
-    Friend WithEvents hightText As System.Windows.Forms.TextBox
+    Friend WithEvents centerXText As System.Windows.Forms.TextBox
+    Friend WithEvents centerYText As System.Windows.Forms.TextBox
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
     Friend WithEvents viewButton As System.Windows.Forms.Button
     Friend WithEvents ContextMenu1 As System.Windows.Forms.ContextMenu

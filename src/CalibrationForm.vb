@@ -181,8 +181,8 @@ Public Class CalibrationForm
         door.Text = threshold
         ' Centre = top-left + half the side. With the default 20 px box at 310,230 this shows
         ' 320,240, the middle of the 640x480 preview.
-        widthText.Text = lefttopx + w / 2
-        hightText.Text = lefttopy + h / 2
+        centerXText.Text = lefttopx + w / 2
+        centerYText.Text = lefttopy + h / 2
 
     End Sub
 
@@ -206,7 +206,7 @@ Public Class CalibrationForm
             ' The centre is read back from the text boxes that drawretangle fills, so each frame
             ' uses the centre from the previous redraw. Val gives 0 for empty or non-numeric text.
             greyScale.Gray = CheckBox1.Checked
-            imgc = greyScale.Process(srcimg, Val(widthText.Text), Val(hightText.Text), threaddoor, PreviewPic.Width)
+            imgc = greyScale.Process(srcimg, Val(centerXText.Text), Val(centerYText.Text), threaddoor, PreviewPic.Width)
             threshold = greyScale.GrayValue
             Dim previous As Image = PreviewPic.Image
             PreviewPic.Image = imgc
@@ -297,7 +297,7 @@ Public Class CalibrationForm
         ' Text drawn straight to the device context is erased by the next Refresh. It therefore
         ' has to come after drawretangle, and it lasts only until the next redraw.
         Using textFont As New Font("細明體", 10)
-            picg.DrawString("前一次畫面：" + n.ToString + ",X=" + widthText.Text + " , Y=" + hightText.Text, textFont, Brushes.Yellow, 10.0F, 10.0F)
+            picg.DrawString("前一次畫面：" + n.ToString + ",X=" + centerXText.Text + " , Y=" + centerYText.Text, textFont, Brushes.Yellow, 10.0F, 10.0F)
         End Using
 
         picg.Dispose()

@@ -95,7 +95,7 @@ Public Class CalibrationFormTests
         Program.Raise(form.PreviewPic, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 120, 240, 0))
         Program.Raise(form.PreviewPic, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 120, 240, 0))
         Program.Pump(300)
-        Assert.Equal("120", form.widthText.Text)
+        Assert.Equal("120", form.centerXText.Text)
         Assert.Equal("18", form.door.Text)
     End Sub
 
@@ -103,7 +103,7 @@ Public Class CalibrationFormTests
     Public Sub SizeButtonsGrowTheBoxAndShrinkItToTheLeastSize()
         form.Button1.PerformClick()
         Assert.Equal(22, form.Getwidth())
-        Assert.Equal("321", form.widthText.Text)
+        Assert.Equal("321", form.centerXText.Text)
         For grow As Integer = 1 To 4
             form.Button1.PerformClick()
         Next
