@@ -45,7 +45,7 @@ Partial Class CalibrationForm
         Me.sourcePic = New System.Windows.Forms.PictureBox
         Me.SizeText = New System.Windows.Forms.TextBox
         Me.Timer2 = New System.Windows.Forms.Timer(Me.components)
-        Me.door = New System.Windows.Forms.TextBox
+        Me.grayValueText = New System.Windows.Forms.TextBox
         Me.Label3 = New System.Windows.Forms.Label
         Me.Label4 = New System.Windows.Forms.Label
         Me.Label5 = New System.Windows.Forms.Label
@@ -243,12 +243,12 @@ Partial Class CalibrationForm
         '
         Me.Timer2.Interval = 150
         '
-        'door
+        'grayValueText
         '
-        Me.door.Location = New System.Drawing.Point(804, 329)
-        Me.door.Name = "door"
-        Me.door.Size = New System.Drawing.Size(50, 22)
-        Me.door.TabIndex = 13
+        Me.grayValueText.Location = New System.Drawing.Point(804, 329)
+        Me.grayValueText.Name = "grayValueText"
+        Me.grayValueText.Size = New System.Drawing.Size(50, 22)
+        Me.grayValueText.TabIndex = 13
         '
         'Label3
         '
@@ -355,7 +355,7 @@ Partial Class CalibrationForm
         Me.Controls.Add(Me.Label5)
         Me.Controls.Add(Me.HScrollBar1)
         Me.Controls.Add(Me.Label3)
-        Me.Controls.Add(Me.door)
+        Me.Controls.Add(Me.grayValueText)
         Me.Controls.Add(Me.SizeText)
         Me.Controls.Add(Me.Button2)
         Me.Controls.Add(Me.Button1)
@@ -400,7 +400,7 @@ Partial Class CalibrationForm
     Friend WithEvents SizeText As System.Windows.Forms.TextBox
     Friend WithEvents Timer2 As System.Windows.Forms.Timer
     Friend WithEvents Button4 As System.Windows.Forms.Button
-    Friend WithEvents door As System.Windows.Forms.TextBox
+    Friend WithEvents grayValueText As System.Windows.Forms.TextBox
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents Label5 As System.Windows.Forms.Label

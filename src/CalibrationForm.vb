@@ -13,7 +13,7 @@ Public Class CalibrationForm
     Private g As Graphics
     Private w, h As Integer
     Private lefttopx, lefttopy As Single
-    Public threshold As Integer
+    Public grayValue As Integer
     Public threaddoor As Integer
     Private mythreshold As String
 
@@ -178,7 +178,7 @@ Public Class CalibrationForm
         PreviewPic.Refresh()
         g.DrawLine(p, lefttopx, lefttopy + h / 2.0F, lefttopx + w, lefttopy + h / 2.0F)
         g.DrawLine(p, lefttopx + w / 2.0F, lefttopy, lefttopx + w / 2.0F, lefttopy + h)
-        door.Text = threshold
+        grayValueText.Text = grayValue
         ' Centre = top-left + half the side. With the default 20 px box at 310,230 this shows
         ' 320,240, the middle of the 640x480 preview.
         centerXText.Text = lefttopx + w / 2
@@ -207,7 +207,7 @@ Public Class CalibrationForm
             ' uses the centre from the previous redraw. Val gives 0 for empty or non-numeric text.
             greyScale.Gray = CheckBox1.Checked
             imgc = greyScale.Process(srcimg, Val(centerXText.Text), Val(centerYText.Text), threaddoor, PreviewPic.Width)
-            threshold = greyScale.GrayValue
+            grayValue = greyScale.GrayValue
             Dim previous As Image = PreviewPic.Image
             PreviewPic.Image = imgc
             If previous IsNot Nothing Then previous.Dispose()

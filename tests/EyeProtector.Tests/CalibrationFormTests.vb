@@ -90,13 +90,13 @@ Public Class CalibrationFormTests
     <Fact>
     Public Sub GrayValueFollowsTheDraggedCentre()
         Preview(Color.FromArgb(10, 20, 30), Color.FromArgb(200, 150, 100))
-        Assert.Equal("159", form.door.Text)
+        Assert.Equal("159", form.grayValueText.Text)
         Program.Raise(form.PreviewPic, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 320, 240, 0))
         Program.Raise(form.PreviewPic, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 120, 240, 0))
         Program.Raise(form.PreviewPic, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 120, 240, 0))
         Program.Pump(300)
         Assert.Equal("120", form.centerXText.Text)
-        Assert.Equal("18", form.door.Text)
+        Assert.Equal("18", form.grayValueText.Text)
     End Sub
 
     <Fact>
