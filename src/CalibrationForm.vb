@@ -14,7 +14,7 @@ Public Class CalibrationForm
     Private w, h As Integer
     Private lefttopx, lefttopy As Single
     Public grayValue As Integer
-    Public threaddoor As Integer
+    Public threshold As Integer
     Private mythreshold As String
 
     Public Sub New()
@@ -29,7 +29,7 @@ Public Class CalibrationForm
         h = w
         ' The starting threshold comes from the label text (128), not from the scroll bar, until
         ' the bar is moved.
-        threaddoor = Val(Label5.Text)
+        threshold = Val(Label5.Text)
         ' The box starts centred: (640 − 20) / 2 = 310 and (480 − 20) / 2 = 230.
         lefttopx = (PreviewPic.Width - w) / 2
         lefttopy = (PreviewPic.Height - h) / 2
@@ -206,7 +206,7 @@ Public Class CalibrationForm
             ' The centre is read back from the text boxes that drawretangle fills, so each frame
             ' uses the centre from the previous redraw. Val gives 0 for empty or non-numeric text.
             greyScale.Gray = CheckBox1.Checked
-            imgc = greyScale.Process(srcimg, Val(centerXText.Text), Val(centerYText.Text), threaddoor, PreviewPic.Width)
+            imgc = greyScale.Process(srcimg, Val(centerXText.Text), Val(centerYText.Text), threshold, PreviewPic.Width)
             grayValue = greyScale.GrayValue
             Dim previous As Image = PreviewPic.Image
             PreviewPic.Image = imgc
@@ -350,8 +350,8 @@ Public Class CalibrationForm
     Private Sub HScrollBar1_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles HScrollBar1.Scroll
 
         ' With LargeChange 2 and Maximum 255, scrolling stops at 255 − 2 + 1 = 254.
-        threaddoor = HScrollBar1.Value
-        Label5.Text = threaddoor.ToString
+        threshold = HScrollBar1.Value
+        Label5.Text = threshold.ToString
 
     End Sub
 
